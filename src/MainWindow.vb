@@ -103,7 +103,7 @@ Partial Public Class MainWindow
     Private Sub ReinitialiseTimer()
         Try
             ' Stopping and restarting makes the new interval count from now.
-            dt.[Stop]()
+            dt.Stop()
             ' Whole seconds, so a setting of 5 gives a 5 second tick.
             dt.Interval = New TimeSpan(0, 0, My.Settings.UpdateInterval)
             dt.Start()
