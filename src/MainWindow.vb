@@ -103,10 +103,10 @@ Partial Public Class MainWindow
     Private Sub ReinitialiseTimer()
         Try
             ' Stopping and restarting makes the new interval count from now.
-            dt.Stop()
+            dispatcherTimer.Stop()
             ' Whole seconds, so a setting of 5 gives a 5 second tick.
-            dt.Interval = New TimeSpan(0, 0, My.Settings.UpdateInterval)
-            dt.Start()
+            dispatcherTimer.Interval = New TimeSpan(0, 0, My.Settings.UpdateInterval)
+            dispatcherTimer.Start()
         Catch ex As Exception
             MsgBox("Error setting up timer: " & ex.Message, vbExclamation)
         End Try
@@ -116,9 +116,9 @@ Partial Public Class MainWindow
         Try
             ' The handler is attached only here, once on load. ReinitialiseTimer does not add it
             ' again, so each tick runs UpdateData once.
-            AddHandler dt.Tick, AddressOf dispatcherTimer_Tick
-            dt.Interval = New TimeSpan(0, 0, My.Settings.UpdateInterval)
-            dt.Start()
+            AddHandler dispatcherTimer.Tick, AddressOf dispatcherTimer_Tick
+            dispatcherTimer.Interval = New TimeSpan(0, 0, My.Settings.UpdateInterval)
+            dispatcherTimer.Start()
         Catch ex As Exception
             MsgBox("Error setting up timer: " & ex.Message, vbExclamation)
         End Try
@@ -137,7 +137,7 @@ Partial Public Class MainWindow
         SetupTimer()
     End Sub
 
-    Dim dt As New DispatcherTimer
+    Dim dispatcherTimer As New DispatcherTimer
 
     Public Sub dispatcherTimer_Tick(ByVal sender As Object, ByVal e As EventArgs)
         UpdateData()
